@@ -1,0 +1,18 @@
+Public Class Form1Tests
+    <Fact>
+    Public Sub MainFormOpensWithTheListsFilled()
+        Dim App As Object = Activator.CreateInstance(GetType(Form1).Assembly.GetType("DragListExample.My.MyApplication"), True)
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public
+        App.GetType.GetMethod("OnCreateMainForm", Flags).Invoke(App, Nothing)
+        Using F As Form1 = CType(App.GetType.GetProperty("MainForm", Flags).GetValue(App), Form1)
+            F.Show()
+            Dim Hours As Array = List(F, "DlcHours").Items
+            Assert.Equal({24, "00 Am", "12 Pm", "11 Pm"}, {Hours.Length, Hours.GetValue(0), Hours.GetValue(12), Hours.GetValue(23)})
+            Assert.Equal(Enumerable.Range(0, 60).Select(Function(M) M.ToString("00")), List(F, "DLCMinutes").Items.Cast(Of String))
+            Assert.Equal({"First Element", "Second Element", "Third Element", "Fourth Element"}, List(F, "DLCString").Items.Cast(Of String))
+            Assert.Equal([Enum].GetValues(GetType(FormBorderStyle)).Cast(Of Object), List(F, "DLCObjects1").Items.Cast(Of Object))
+            Assert.Equal({"Red", "Green", "Blue", "Yellow"}, List(F, "DLCObjects2").Items.Cast(Of Object).Select(Function(C) C.ToString))
+            Assert.Equal(Enumerable.Range(0, 1000), List(F, "DLCAThousand").Items.Cast(Of Integer))
+        End Using
+    End Sub
+End Class
