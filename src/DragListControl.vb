@@ -230,6 +230,12 @@ Public Class DragListControl
         PctItemList.Location = New Point(1, 1)
     End Sub
     ''' <summary>
+    ''' While the popup is open it takes Escape and closes itself, so that close cancels the drag.
+    ''' </summary>
+    Private Sub PopUpD_Closed(sender As Object, e As ToolStripDropDownClosedEventArgs) Handles PopUpD.Closed
+        If e.CloseReason = ToolStripDropDownCloseReason.Keyboard Then Me_KeyDown(Me, New KeyEventArgs(Keys.Escape))
+    End Sub
+    ''' <summary>
     ''' Without this, Up, Down and Escape would go to focus navigation and never reach KeyDown.
     ''' </summary>
     Protected Overrides Function IsInputKey(ByVal KeyData As System.Windows.Forms.Keys) As Boolean
@@ -240,6 +246,8 @@ Public Class DragListControl
             PopUpD.Close()
             IsDragging = False
             Tmr.Stop()
+            ' The release that follows counts as a press in the middle, so it steps nothing.
+            LastMouseDownY = Height \ 2
             e.Handled = True
         ElseIf Not IsDragging AndAlso e.KeyCode = Keys.Up Then
             ' Keys fake a press above or below the item: Y = 0 lies above its top and Height lies

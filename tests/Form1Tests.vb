@@ -15,4 +15,14 @@ Public Class Form1Tests
             Assert.Equal(Enumerable.Range(0, 1000), List(F, "DLCAThousand").Items.Cast(Of Integer))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub EscapeDuringADragKeepsTheItemAfterTheRelease()
+        Using F As Form1 = ShownForm1()
+            Dim L As DragListControl = List(F, "DLCString")
+            L.CurrentIndex = 3
+            Drag(L, 2, Escape:=True)
+            Assert.Equal(3, L.CurrentIndex)
+        End Using
+    End Sub
 End Class
