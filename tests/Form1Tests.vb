@@ -17,12 +17,70 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub ClicksAboveAndBelowStepAndWrapWhileTheMiddleDoesNothing()
+        Using F As Form1 = ShownForm1()
+            Dim L As DragListControl = List(F, "DLCString")
+            Dim ItemTop As Integer = (L.Height - RowHeight(L)) \ 2
+            Dim Seen As New List(Of Integer)
+            ' The upper arrow, the middle, the item's top and bottom 20%, the lower arrow.
+            For Each Y As Integer In {2, L.Height \ 2, ItemTop + 1, ItemTop + RowHeight(L) - 2, L.Height - 2}
+                Xdo("mousemove " & At(L, Y) & " click 1")
+                Seen.Add(L.CurrentIndex)
+            Next
+            Assert.Equal({3, 3, 2, 3, 0}, Seen)
+
+            L.Items = New Object() {}
+            Xdo("mousemove " & At(L, 2) & " click 1")
+            Assert.Equal(-1, L.CurrentIndex)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpAndDownKeysStepAndWrap()
+        Using F As Form1 = ShownForm1()
+            Dim L As DragListControl = List(F, "DLCString")
+            L.Focus()
+            Dim Seen As New List(Of Integer)
+            For Each Key As String In {"Up", "Down", "Down"}
+                Xdo("key " & Key)
+                Seen.Add(L.CurrentIndex)
+            Next
+            Assert.Equal({3, 0, 1}, Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DragMovesByTheRowsDraggedAndWrapsPastEitherEnd()
+        Using F As Form1 = ShownForm1()
+            Dim L As DragListControl = List(F, "DLCString")
+            L.CurrentIndex = 3
+            Drag(L, 2)
+            Assert.Equal(1, L.CurrentIndex)
+            Drag(L, -2)
+            Assert.Equal(3, L.CurrentIndex)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EscapeDuringADragKeepsTheItemAfterTheRelease()
         Using F As Form1 = ShownForm1()
             Dim L As DragListControl = List(F, "DLCString")
             L.CurrentIndex = 3
             Drag(L, 2, Escape:=True)
             Assert.Equal(3, L.CurrentIndex)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChosenItemsSetTitleBorderAndBackColour()
+        Using F As Form1 = ShownForm1()
+            List(F, "DLCString").CurrentIndex = 2
+            Dim Borders As DragListControl = List(F, "DLCObjects1")
+            Borders.CurrentIndex = Array.IndexOf(Borders.Items, FormBorderStyle.FixedToolWindow)
+            List(F, "DLCObjects2").CurrentIndex = 2
+            Assert.Equal("Third Element", F.Text)
+            Assert.Equal(FormBorderStyle.FixedToolWindow, F.FormBorderStyle)
+            Assert.Equal(Color.Blue, F.BackColor)
         End Using
     End Sub
 End Class
