@@ -28,7 +28,10 @@ Public Class DragListControl
     Private Sub Me_FontChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.FontChanged
         ' Row height is one line of text plus 2 px. The minimum size leaves 5 px above and below
         ' the item for the arrows.
-        Dim S As SizeF = PctCurrentItem.CreateGraphics.MeasureString("0", PctCurrentItem.Font)
+        Dim S As SizeF
+        Using G As Graphics = PctCurrentItem.CreateGraphics
+            S = G.MeasureString("0", PctCurrentItem.Font)
+        End Using
         PctCurrentItem.Height = CInt(S.Height + 2)
 
         'Calculate the minimum size of the Control to fit at least one Item in.
@@ -85,6 +88,9 @@ Public Class DragListControl
                     ' An empty array has upper bound -1, so CurrentIndex becomes -1 and
                     ' CurrentItem returns Nothing.
                     _CurrentIndex = _Items.GetUpperBound(0)
+                ElseIf _CurrentIndex < 0 Then
+                    ' A list that was empty starts at its first item.
+                    _CurrentIndex = 0
                 End If
                 PctCurrentItem.Invalidate()
             End If
@@ -180,6 +186,8 @@ Public Class DragListControl
         If e.Button = Windows.Forms.MouseButtons.Left AndAlso Not IsDragging AndAlso (PointToClient(MousePosition).Y - LastMouseDownY > 5 OrElse PointToClient(MousePosition).Y - LastMouseDownY < -5) AndAlso _Items.GetUpperBound(0) >= 0 Then
             'SECTION: Init start
             IsDragging = True
+            ' The timer now runs the drag, so a step slide still running ends here.
+            AnimationStep = 0
             ' The popup shows at most MaxItemCountHeightInPanel rows and never exceeds 80% of the
             ' working area height. For example, 20 px rows and 12 items give 7 * 20 = 140 px.
             Dim TargetHeight As Integer = PctCurrentItem.Height * If(Items.GetUpperBound(0) < MaxItemCountHeightInPanel, Items.GetUpperBound(0) + 1, MaxItemCountHeightInPanel)
@@ -331,21 +339,26 @@ Public Class DragListControl
         Dim UnRoundedArrowXOffset As Single = PctCurrentItem.Top - 1
         Dim ArrowRelativeLineStepSizeX As Single = UnRoundedArrowXOffset / 4
         'SECTION: Arrows
-        e.Graphics.DrawLines(New Pen(ArrowColor, ArrowRelativeLineStepSizeX * _ArrowWidth), New PointF() {New PointF((Me.Width / 2.0F) - UnRoundedArrowXOffset * 2, UnRoundedArrowXOffset), New PointF(Me.Width / 2.0F, 0), New PointF((Me.Width / 2.0F) + UnRoundedArrowXOffset * 2, UnRoundedArrowXOffset)})
-        e.Graphics.DrawLines(New Pen(ArrowColor, ArrowRelativeLineStepSizeX * _ArrowWidth), New PointF() {New PointF((Me.Width / 2.0F) - UnRoundedArrowXOffset * 2, Me.Height - UnRoundedArrowXOffset), New PointF(Me.Width / 2.0F, Me.Height - 0), New PointF((Me.Width / 2.0F) + UnRoundedArrowXOffset * 2, Me.Height - UnRoundedArrowXOffset)})
+        Using ArrowPen As New Pen(ArrowColor, ArrowRelativeLineStepSizeX * _ArrowWidth)
+            e.Graphics.DrawLines(ArrowPen, New PointF() {New PointF((Me.Width / 2.0F) - UnRoundedArrowXOffset * 2, UnRoundedArrowXOffset), New PointF(Me.Width / 2.0F, 0), New PointF((Me.Width / 2.0F) + UnRoundedArrowXOffset * 2, UnRoundedArrowXOffset)})
+            e.Graphics.DrawLines(ArrowPen, New PointF() {New PointF((Me.Width / 2.0F) - UnRoundedArrowXOffset * 2, Me.Height - UnRoundedArrowXOffset), New PointF(Me.Width / 2.0F, Me.Height - 0), New PointF((Me.Width / 2.0F) + UnRoundedArrowXOffset * 2, Me.Height - UnRoundedArrowXOffset)})
+        End Using
 
         'SECTION: Border
         If Me.Focused Then
-            Dim Pen As New Pen(SystemColors.Highlight)
-            Pen.DashStyle = Drawing2D.DashStyle.Dash
-            e.Graphics.DrawRectangle(Pen, 0, 0, Width - 1, Height - 1)
+            Using Pen As New Pen(SystemColors.Highlight)
+                Pen.DashStyle = Drawing2D.DashStyle.Dash
+                e.Graphics.DrawRectangle(Pen, 0, 0, Width - 1, Height - 1)
+            End Using
         End If
 
         'SECTION: Enabled
         'If enabled = false we grey out the entire component.
         If Not Me.Enabled Then
             ' A half-transparent white overlay greys out the arrows and border.
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(128, 255, 255, 255)), 0, 0, Me.Width, Me.Height)
+            Using Brush As New SolidBrush(Color.FromArgb(128, 255, 255, 255))
+                e.Graphics.FillRectangle(Brush, 0, 0, Me.Width, Me.Height)
+            End Using
         End If
     End Sub
 
@@ -364,9 +377,13 @@ Public Class DragListControl
             Text = Items.GetValue(_CurrentIndex).ToString
             S = e.Graphics.MeasureString(Text, PctCurrentItem.Font)
             If AnimationStep = 0 Then
-                e.Graphics.DrawString(Text, PctCurrentItem.Font, New SolidBrush(ForeColor), CInt((PctCurrentItem.Width / 2) - (S.Width / 2)), 1)
+                Using Brush As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(Text, PctCurrentItem.Font, Brush, CInt((PctCurrentItem.Width / 2) - (S.Width / 2)), 1)
+                End Using
             Else
-                e.Graphics.DrawString(Text, PctCurrentItem.Font, New SolidBrush(ForeColor), CInt((PctCurrentItem.Width / 2) - (S.Width / 2)), 1 + (AnimationStep * S.Height))
+                Using Brush As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(Text, PctCurrentItem.Font, Brush, CInt((PctCurrentItem.Width / 2) - (S.Width / 2)), 1 + (AnimationStep * S.Height))
+                End Using
 
                 'Index of the neighbouring item
                 Dim Index As Integer = _CurrentIndex + If(AnimationDirectionIsUp, 1, -1)
@@ -378,12 +395,16 @@ Public Class DragListControl
 
                 Text = Items.GetValue(Index).ToString
                 S = e.Graphics.MeasureString(Text, PctCurrentItem.Font)
-                e.Graphics.DrawString(Text, PctCurrentItem.Font, New SolidBrush(ForeColor), CInt((PctCurrentItem.Width / 2) - (S.Width / 2)), 1 + (AnimationStep * S.Height) + PctCurrentItem.Height * If(AnimationDirectionIsUp, 1, -1))
+                Using Brush As New SolidBrush(ForeColor)
+                    e.Graphics.DrawString(Text, PctCurrentItem.Font, Brush, CInt((PctCurrentItem.Width / 2) - (S.Width / 2)), 1 + (AnimationStep * S.Height) + PctCurrentItem.Height * If(AnimationDirectionIsUp, 1, -1))
+                End Using
             End If
         End If
         'If enabled = false we give the control a greyed out look
         If Not Enabled Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(128, 255, 255, 255)), 0, 0, PctCurrentItem.Width, PctCurrentItem.Height)
+            Using Brush As New SolidBrush(Color.FromArgb(128, 255, 255, 255))
+                e.Graphics.FillRectangle(Brush, 0, 0, PctCurrentItem.Width, PctCurrentItem.Height)
+            End Using
         End If
     End Sub
 
@@ -407,13 +428,17 @@ Public Class DragListControl
                         Dim Text As String
                         Text = Items.GetValue(n).ToString
                         S = e.Graphics.MeasureString(Text, Font)
-                        e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), CInt((Width / 2) - (S.Width / 2)), IPosition)
+                        Using Brush As New SolidBrush(ForeColor)
+                            e.Graphics.DrawString(Text, Font, Brush, CInt((Width / 2) - (S.Width / 2)), IPosition)
+                        End Using
                     End If
                     IPosition += PctCurrentItem.Height
                 Next
             Next
             'Selection marker here.
-            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(64, 0, 0, 0)), 0, PcitureContentCurrentTop - PictureListCurrentTop, PctItemList.Width - 1, PctCurrentItem.Height)
+            Using Pen As New Pen(Color.FromArgb(64, 0, 0, 0))
+                e.Graphics.DrawRectangle(Pen, 0, PcitureContentCurrentTop - PictureListCurrentTop, PctItemList.Width - 1, PctCurrentItem.Height)
+            End Using
         End If
     End Sub
 End Class

@@ -18,6 +18,8 @@ Public Class DragListControlTests
             L.Items = New Object() {}
             Assert.Equal(-1, L.CurrentIndex)
             Assert.Null(L.CurrentItem)
+            L.Items = {"p", "q"}
+            Assert.Equal("p", L.CurrentItem)
         End Using
     End Sub
 
