@@ -141,7 +141,7 @@ Public Class DragListControl
     Private MaxDragMultiplier As Single
     Private CurrentDragYAmount As Integer
 
-    Private PcitureContentCurrentTop As Integer
+    Private PictureContentCurrentTop As Integer
     Private PictureListCurrentTop As Integer
 
     Private Sub PctCurrentItem_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PctCurrentItem.MouseDown, MyBase.MouseDown
@@ -197,7 +197,7 @@ Public Class DragListControl
             ' Centres the popup on the control vertically, then keeps it inside the working area
             ' with a 5 px bottom margin.
             PictureListCurrentTop = CInt(PointToScreen(New Point(0, 0)).Y + (Height / 2.0F) - (TargetHeight / 2.0F))
-            PcitureContentCurrentTop = PctCurrentItem.PointToScreen(New Point(0, 0)).Y
+            PictureContentCurrentTop = PctCurrentItem.PointToScreen(New Point(0, 0)).Y
             If PictureListCurrentTop < 0 Then PictureListCurrentTop = 0
             If PictureListCurrentTop + TargetHeight > My.Computer.Screen.WorkingArea.Height - 5 Then
                 PictureListCurrentTop = My.Computer.Screen.WorkingArea.Height - TargetHeight - 5
@@ -412,7 +412,7 @@ Public Class DragListControl
         If IsDragging Then
             ' Screen offset of the marker row inside the popup, minus the rows above the current
             ' item and the drag. It is then wrapped into -(list height) to 0.
-            Dim IPosition As Integer = PcitureContentCurrentTop - PictureListCurrentTop - (_CurrentIndex * PctCurrentItem.Height) - CurrentDragYAmount
+            Dim IPosition As Integer = PictureContentCurrentTop - PictureListCurrentTop - (_CurrentIndex * PctCurrentItem.Height) - CurrentDragYAmount
             While IPosition > 0
                 IPosition -= PctCurrentItem.Height * (_Items.GetUpperBound(0) + 1)
             End While
@@ -437,7 +437,7 @@ Public Class DragListControl
             Next
             'Selection marker here.
             Using Pen As New Pen(Color.FromArgb(64, 0, 0, 0))
-                e.Graphics.DrawRectangle(Pen, 0, PcitureContentCurrentTop - PictureListCurrentTop, PctItemList.Width - 1, PctCurrentItem.Height)
+                e.Graphics.DrawRectangle(Pen, 0, PictureContentCurrentTop - PictureListCurrentTop, PctItemList.Width - 1, PctCurrentItem.Height)
             End Using
         End If
     End Sub
