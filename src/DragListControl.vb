@@ -316,8 +316,8 @@ Public Class DragListControl
         Else
             ' A slide lasts 0.25 s. AnimationStep runs from ±1 down to 0, negative when moving up,
             ' and 0 means no slide.
-            Dim TimeEplapsed As TimeSpan = (Now - AnimationStartTime)
-            Dim ProportionElapsed As Single = CSng(TimeEplapsed.TotalSeconds * 4)
+            Dim TimeElapsed As TimeSpan = (Now - AnimationStartTime)
+            Dim ProportionElapsed As Single = CSng(TimeElapsed.TotalSeconds * 4)
 
             If ProportionElapsed >= 1 Then
                 'STOP
