@@ -370,7 +370,7 @@ Public Class DragListControl
         Invalidate()
     End Sub
 
-    Private Sub PnlCurrentItem_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PctCurrentItem.Paint
+    Private Sub PctCurrentItem_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PctCurrentItem.Paint
         If Not (_CurrentIndex < 0 OrElse _CurrentIndex > Items.GetUpperBound(0)) Then
             Dim S As SizeF
             Dim Text As String
