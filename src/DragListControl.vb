@@ -210,7 +210,8 @@ Public Class DragListControl
                 MinDragMultiplier = (PctCurrentItem.Height * (Items.GetUpperBound(0) + 1)) / 0.8F / My.Computer.Screen.WorkingArea.Height
             End If
             ' Above 3, the base speed is capped at 3 and a faster top speed is used for long
-            ' drags. With the numbers above this is (100 - 800 / 6 / 20) / (250 / 20), about 7.47.
+            ' drags. For example, 200 items of 20 px on a 1000 px working area give
+            ' (100 - 800 / 6 / 20) / (250 / 20), about 7.47.
             If MinDragMultiplier > 3 Then
                 MaxDragMultiplier = (((Items.GetUpperBound(0) + 1) / 2.0F) - ((My.Computer.Screen.WorkingArea.Height * 0.8F) / 6 / PctCurrentItem.Height)) / ((My.Computer.Screen.WorkingArea.Height / 4.0F) / PctCurrentItem.Height)
                 MinDragMultiplier = 3
